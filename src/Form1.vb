@@ -95,14 +95,14 @@ Public Class Form1
             ' at two digits, so the prefix is always five characters.
             If inpdir.GetFiles().Count < 100 Then
                 Using ziper As New ZipFile
-                    For Each fil In inpdir.GetFiles
+                    For Each fil In inpdir.GetFiles.OrderBy(Function(f) f.Name)
                         If fil.Extension.EndsWith("mp3") Or fil.Extension.EndsWith("wma") Or fil.Extension.EndsWith("wav") _
                             Or fil.Extension.EndsWith("mp2") Or fil.Extension.EndsWith("mpa") Or fil.Extension.EndsWith("mid") _
                             Or fil.Extension.EndsWith("midi") Or fil.Extension.EndsWith("rmi") Or fil.Extension.EndsWith("aif") _
                             Or fil.Extension.EndsWith("aifc") Or fil.Extension.EndsWith("aiff") Or fil.Extension.EndsWith("au") Or fil.Extension.EndsWith("snd") Then
                             Dim enit As ZipEntry = ziper.AddFile(fil.FullName)
                             ' With saver, files already carry their TrNN. prefix from the temp
-                            ' folder and keep it. Otherwise they are numbered in enumeration
+                            ' folder and keep it. Otherwise they are numbered in name
                             ' order, e.g. counter 7 gives "Tr07.x.mp3" and counter 12 gives
                             ' "Tr12.x.mp3".
                             If saver = True Then
@@ -157,7 +157,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim argz As String = Microsoft.VisualBasic.Command()
-        If argz <> "" Then
+        If argz <> "" And opener = False Then
             If My.Application.CommandLineArgs(0) <> "doassoc" Then
                 ' The shell passes the path quoted and followed by a space, as registered in
                 ' CheckAssociation. `"C:\a.mdws" ` therefore loses its first character and last
@@ -187,7 +187,9 @@ Public Class Form1
                         My.Computer.FileSystem.DeleteDirectory("C:/Valnetia Technologies/mdws-temp/", FileIO.DeleteDirectoryOption.DeleteAllContents)
                     Catch ex As Exception
                     End Try
-                    My.Computer.FileSystem.CopyFile(argz, "C:/Valnetia Technologies/mdws-temp/" & argz)
+                    My.Computer.FileSystem.CopyFile(argz, "C:/Valnetia Technologies/mdws-temp/Tr01." & IO.Path.GetFileName(argz))
+                    spl = "Tr01." & IO.Path.GetFileName(argz)
+                    PlayL.Items.Add("Tr01").SubItems.Add(IO.Path.GetFileName(argz))
                     curpl = argz
                     Dim splway() = spl.Split("/")
                     MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
@@ -210,7 +212,7 @@ Public Class Form1
             End If
             If IsError(lastplayed) Then
                 curpl = "NONE"
-            ElseIf lastplayed = 0 Then
+            ElseIf curpl = "" Then
                 curpl = "NONE"
             End If
         End If
@@ -255,7 +257,7 @@ Public Class Form1
 
 
         If MainPlayer.playState = WMPPlayState.wmppsPlaying Then
-            Me.Text = "GarleVik - " + MainPlayer.currentMedia.sourceURL.Substring(33) + " " + MainPlayer.Ctlcontrols.currentPositionString
+            Me.Text = "GarleVik - " + MainPlayer.currentMedia.sourceURL.Substring(35) + " " + MainPlayer.Ctlcontrols.currentPositionString
         Else
             Me.Text = "GarleVik"
         End If
@@ -340,6 +342,7 @@ Public Class Form1
                             MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
                             Button1.Image = My.Resources.av_pause
                             lastplayed = PlayL.Items(0).Index
+                            ControlTimer.Start()
                         End If
                     End If
                 End If
