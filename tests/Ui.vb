@@ -20,6 +20,8 @@ Public Class Ui
         Folder = Path.Combine(Path.GetTempPath(), "garlevik-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
         Environment.CurrentDirectory = Folder
+        ' The file dialogs fall back to the desktop folder when the last one they showed is gone.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         GarleVik.My.MySettings.Default.FirstTime = False
         AddHandler watcher.Tick, AddressOf AnswerOpenForm
         watcher.Start()
