@@ -790,6 +790,8 @@ Public Class Form1
     End Sub
 
     Private Sub QuitMediaweesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitMediaweesToolStripMenuItem.Click
+        ' The icon is taken down first: under Mono a tray icon still shown at End stops the exit.
+        Sys.Visible = False
         End
     End Sub
 
