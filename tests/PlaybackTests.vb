@@ -14,7 +14,7 @@ Public Class PlaybackTests
     <Fact>
     Public Sub PlayPauseStopFForwardAndMuteDriveThePlayer()
         Using ui As New Ui
-            Dim f = Loaded(ui)
+            Dim f = Loaded(ui, 30)
             Dim player = f.MainPlayer
             f.Button1.PerformClick()
             Assert.Equal(WMPPlayState.wmppsPaused, player.playState)
@@ -39,7 +39,7 @@ Public Class PlaybackTests
     <Fact>
     Public Sub PreviousAndNextWrapAtTheEndsAndADoubleClickPlaysTheRow()
         Using ui As New Ui
-            Dim f = Loaded(ui)
+            Dim f = Loaded(ui, 30)
             f.Button3.PerformClick()
             Assert.Equal("Tr03.c.wav", ui.Playing)
             f.Button6.PerformClick()

@@ -9,7 +9,7 @@ Public Class TrayAndUpdateTests
         Using ui As New Ui
             ui.Start()
             For Each name In {"a.wav", "b.wav"}
-                ui.Wav(name, 5)
+                ui.Wav(name, 30)
             Next
             PlaylistTests.NewPlaylist(ui)
             Dim f = ui.Form
