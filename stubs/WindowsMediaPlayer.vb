@@ -56,10 +56,14 @@ Namespace WMPLib
         Private state As WMPPlayState = WMPPlayState.wmppsUndefined
         Friend media As WMPMedia
 
+        Private Function Position() As Double
+            Return startPosition + clock.Elapsed.TotalSeconds * rate
+        End Function
+
         Public ReadOnly Property playState As WMPPlayState
             Get
                 If (state = WMPPlayState.wmppsPlaying Or state = WMPPlayState.wmppsScanForward) AndAlso media IsNot Nothing _
-                    AndAlso startPosition + clock.Elapsed.TotalSeconds * rate >= media.duration Then
+                    AndAlso Position() >= media.duration Then
                     [stop]()
                 End If
                 Return state
@@ -69,7 +73,7 @@ Namespace WMPLib
         Public Property currentPosition As Double
             Get
                 If playState = WMPPlayState.wmppsStopped Or media Is Nothing Then Return 0
-                Return startPosition + clock.Elapsed.TotalSeconds * rate
+                Return Position()
             End Get
             Set(ByVal value As Double)
                 startPosition = value

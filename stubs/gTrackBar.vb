@@ -111,20 +111,22 @@ Namespace gTrackBar
             MyBase.OnPaint(e)
             Dim r = TrackArea()
             Dim fraction = If(_maxValue = 0, 0, _value / _maxValue)
-            Dim knob As Rectangle
-            Dim low As Rectangle
+            Dim knob, low, track As Rectangle
             If _orientation = Orientation.Vertical Then
                 Dim y = r.Bottom - CInt(fraction * r.Height)
-                e.Graphics.FillRectangle(New SolidBrush(SliderColorHigh.ColorA), r.X + r.Width \ 2 - 2, r.Y, 4, r.Height)
+                track = New Rectangle(r.X + r.Width \ 2 - 2, r.Y, 4, r.Height)
                 low = New Rectangle(r.X + r.Width \ 2 - 2, y, 4, r.Bottom - y)
                 knob = New Rectangle(r.X + (r.Width - SliderSize.Height) \ 2, y - SliderSize.Width \ 2, SliderSize.Height, SliderSize.Width)
             Else
                 Dim x = r.X + CInt(fraction * r.Width)
-                e.Graphics.FillRectangle(New SolidBrush(SliderColorHigh.ColorA), r.X, r.Y + r.Height \ 2 - 2, r.Width, 4)
+                track = New Rectangle(r.X, r.Y + r.Height \ 2 - 2, r.Width, 4)
                 low = New Rectangle(r.X, r.Y + r.Height \ 2 - 2, x - r.X, 4)
                 knob = New Rectangle(x - SliderSize.Width \ 2, r.Y + (r.Height - SliderSize.Height) \ 2, SliderSize.Width, SliderSize.Height)
             End If
-            e.Graphics.FillRectangle(New SolidBrush(SliderColorLow.ColorA), low)
+            Using high As New SolidBrush(SliderColorHigh.ColorA), lowBrush As New SolidBrush(SliderColorLow.ColorA)
+                e.Graphics.FillRectangle(high, track)
+                e.Graphics.FillRectangle(lowBrush, low)
+            End Using
             e.Graphics.FillRectangle(SystemBrushes.ControlDark, knob)
             If LabelShow AndAlso Label IsNot Nothing Then
                 Using format As New StringFormat With {.Alignment = LabelAlighnment}
