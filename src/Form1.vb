@@ -17,7 +17,7 @@ Public Class Form1
     Dim newpl As Boolean
     ''' <summary>
     ''' Fills PlayL and spl from the archive and extracts every accepted entry into the temp folder.
-    ''' Any exception ends the load quietly, keeping the rows already added.
+    ''' Any exception ends the load with a message, keeping the rows already added.
     ''' </summary>
     Private Sub UnzipFile(ByVal inp As String)
         Try
@@ -55,10 +55,11 @@ Public Class Form1
                     Threading.Thread.Sleep(20)
                     ToolStripProgressBar1.Value += 1
                 Next e
-                ToolStripStatusLabel1.Text = String.Format("Finished opening playlist with {0} songs", zip1.Entries.Count)
+                ToolStripStatusLabel1.Text = String.Format("Finished opening playlist with {0} songs", PlayL.Items.Count)
                 Timer2.Start()
             End Using
         Catch ex As Exception
+            MsgBox("Error : " & ex.Message, , "Extraction Error")
         End Try
     End Sub
     ''' <summary>
@@ -96,10 +97,11 @@ Public Class Form1
             If inpdir.GetFiles().Count < 100 Then
                 Using ziper As New ZipFile
                     For Each fil In inpdir.GetFiles.OrderBy(Function(f) f.Name)
-                        If fil.Extension.EndsWith("mp3") Or fil.Extension.EndsWith("wma") Or fil.Extension.EndsWith("wav") _
-                            Or fil.Extension.EndsWith("mp2") Or fil.Extension.EndsWith("mpa") Or fil.Extension.EndsWith("mid") _
-                            Or fil.Extension.EndsWith("midi") Or fil.Extension.EndsWith("rmi") Or fil.Extension.EndsWith("aif") _
-                            Or fil.Extension.EndsWith("aifc") Or fil.Extension.EndsWith("aiff") Or fil.Extension.EndsWith("au") Or fil.Extension.EndsWith("snd") Then
+                        Dim ext As String = fil.Extension.ToLower()
+                        If ext.EndsWith("mp3") Or ext.EndsWith("wma") Or ext.EndsWith("wav") _
+                            Or ext.EndsWith("mp2") Or ext.EndsWith("mpa") Or ext.EndsWith("mid") _
+                            Or ext.EndsWith("midi") Or ext.EndsWith("rmi") Or ext.EndsWith("aif") _
+                            Or ext.EndsWith("aifc") Or ext.EndsWith("aiff") Or ext.EndsWith("au") Or ext.EndsWith("snd") Then
                             Dim enit As ZipEntry = ziper.AddFile(fil.FullName)
                             ' With saver, files already carry their TrNN. prefix from the temp
                             ' folder and keep it. Otherwise they are numbered in name
@@ -134,14 +136,14 @@ Public Class Form1
     ''' </summary>
     Sub CheckAssociation()
         My.Computer.Registry.ClassesRoot.CreateSubKey(".mdws").SetValue("", "MediaweesPlaylist", Microsoft.Win32.RegistryValueKind.String)
-        My.Computer.Registry.ClassesRoot.CreateSubKey("MediaweesPlaylist\shell\open\command").SetValue("", Application.ExecutablePath & " """ & "%1" & """ ", Microsoft.Win32.RegistryValueKind.String)
+        My.Computer.Registry.ClassesRoot.CreateSubKey("MediaweesPlaylist\shell\open\command").SetValue("", """" & Application.ExecutablePath & """ """ & "%1" & """ ", Microsoft.Win32.RegistryValueKind.String)
         My.Settings.FirstTime = False
         End
     End Sub
 
     ''' <summary>
     ''' Relaunches this executable elevated with "doassoc" and waits for it to finish. Declining the
-    ''' elevation prompt makes Start throw.
+    ''' elevation prompt makes Start throw, and the association is then skipped.
     ''' </summary>
     Public Sub assoc()
         Dim startInfo = New ProcessStartInfo()
@@ -150,8 +152,11 @@ Public Class Form1
         startInfo.Arguments = "doassoc"
         Dim proc As New Process
         proc.StartInfo = startInfo
-        proc.Start()
-        proc.WaitForExit()
+        Try
+            proc.Start()
+            proc.WaitForExit()
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -163,7 +168,8 @@ Public Class Form1
                 ' CheckAssociation. `"C:\a.mdws" ` therefore loses its first character and last
                 ' two, leaving C:\a.mdws.
                 argz = argz.Substring(1, argz.Length - 3)
-                If argz.EndsWith(".mdws") Then
+                Dim ext As String = argz.ToLower()
+                If ext.EndsWith(".mdws") Then
                     PlayL.Items.Clear()
                     Try
                         ' The temp folder is cleared so files from an earlier playlist are not
@@ -173,15 +179,18 @@ Public Class Form1
                     End Try
                     UnzipFile(argz)
                     curpl = argz
-                    Dim splway() = spl.Split("/")
-                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
-                    Button1.Image = My.Resources.av_pause
-                    lastplayed = PlayL.Items(0).Index
-                    ControlTimer.Start()
-                ElseIf argz.EndsWith("mp3") Or argz.EndsWith(".wma") Or argz.EndsWith(".wav") _
-                                Or argz.EndsWith(".mp2") Or argz.EndsWith(".mpa") Or argz.EndsWith(".mid") _
-                                Or argz.EndsWith(".midi") Or argz.EndsWith(".rmi") Or argz.EndsWith(".aif") _
-                                Or argz.EndsWith(".aifc") Or argz.EndsWith(".aiff") Or argz.EndsWith(".au") Or argz.EndsWith(".snd") Then
+                    ' A load that failed (its message is shown) leaves no row to play.
+                    If PlayL.Items.Count > 0 Then
+                        Dim splway() = spl.Split("/")
+                        MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
+                        Button1.Image = My.Resources.av_pause
+                        lastplayed = PlayL.Items(0).Index
+                        ControlTimer.Start()
+                    End If
+                ElseIf ext.EndsWith("mp3") Or ext.EndsWith(".wma") Or ext.EndsWith(".wav") _
+                                Or ext.EndsWith(".mp2") Or ext.EndsWith(".mpa") Or ext.EndsWith(".mid") _
+                                Or ext.EndsWith(".midi") Or ext.EndsWith(".rmi") Or ext.EndsWith(".aif") _
+                                Or ext.EndsWith(".aifc") Or ext.EndsWith(".aiff") Or ext.EndsWith(".au") Or ext.EndsWith(".snd") Then
                     PlayL.Items.Clear()
                     Try
                         My.Computer.FileSystem.DeleteDirectory("C:/Valnetia Technologies/mdws-temp/", FileIO.DeleteDirectoryOption.DeleteAllContents)
@@ -338,11 +347,16 @@ Public Class Form1
                             UnzipFile(fold2.FileName)
                             lastplayed = 0
                             curpl = fold2.FileName
-                            Dim splway() = spl.Split("/")
-                            MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
-                            Button1.Image = My.Resources.av_pause
-                            lastplayed = PlayL.Items(0).Index
-                            ControlTimer.Start()
+                            ' A folder without audio files gives an empty playlist: playback stops.
+                            If PlayL.Items.Count > 0 Then
+                                Dim splway() = spl.Split("/")
+                                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
+                                Button1.Image = My.Resources.av_pause
+                                lastplayed = PlayL.Items(0).Index
+                                ControlTimer.Start()
+                            Else
+                                Button2_Click(Nothing, Nothing)
+                            End If
                         End If
                     End If
                 End If
@@ -381,13 +395,17 @@ Public Class Form1
                 End Try
             End Try
             ' A new form is loaded from the chosen archive and shown, then this one closes. set1
-            ' needs at least one row in the new list.
+            ' needs at least one row in the new list, so a failed load keeps this form, stopped.
             Dim use As New Form1
             use.UnzipFile(fold.FileName)
-            Dim splway() = use.spl.Split("/")
-            use.set1(fold.FileName, splway(use.PlayL.Items(0).Index))
-            use.Show()
-            Me.Close()
+            If use.PlayL.Items.Count > 0 Then
+                Dim splway() = use.spl.Split("/")
+                use.set1(fold.FileName, splway(use.PlayL.Items(0).Index))
+                use.Show()
+                Me.Close()
+            Else
+                Button2_Click(Nothing, Nothing)
+            End If
         End If
     End Sub
 
@@ -577,7 +595,7 @@ Public Class Form1
                 ' Finds the file's current number by locating its title in the pre-drag spl list.
                 ' That slot's "TrNN." name is the file as it exists on disk now.
                 For f = 1 To PlayL.Items.Count
-                    If str(f - 1).ToString.Contains(PlayL.Items(l - 1).SubItems(1).Text) Then
+                    If str(f - 1).ToString.Substring(5) = PlayL.Items(l - 1).SubItems(1).Text Then
                         Dim pre As String = ""
                         If f >= 10 Then
                             pre = "Tr" & f.ToString
@@ -704,6 +722,8 @@ Public Class Form1
     ''' </summary>
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
         If PlayL.SelectedItems.Count > 0 And PlayL.Items.Count > 1 Then
+            ' As in Button2_Click, the timer stops first so the stop is not read as a track end.
+            ControlTimer.Stop()
             MainPlayer.Ctlcontrols.stop()
             My.Computer.FileSystem.DeleteFile("C:/Valnetia Technologies/mdws-temp/" & PlayL.SelectedItems(0).SubItems(0).Text & "." & PlayL.SelectedItems(0).SubItems(1).Text)
             spl = ""
@@ -713,6 +733,9 @@ Public Class Form1
 
             Dim many As Integer
             many = PlayL.SelectedItems(0).Index
+            ' lastplayed keeps to its track while later rows shift down. When its own row goes, it
+            ' steps back one row (row 0 stays), so it still names a row.
+            If lastplayed >= many And lastplayed > 0 Then lastplayed -= 1
             PlayL.SelectedItems(0).Remove()
 
             ' Rows after the removed one shift down by one number, and their files are renamed to

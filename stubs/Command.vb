@@ -1,6 +1,6 @@
 ' Stand-in for Microsoft.VisualBasic's Command(), compiled into src/GarleVik.vbproj. Mono's runtime
 ' rebuilds the text from the parsed arguments and quotes an empty one, so the association's command
-' line `<exe> "file" ` came back as `"file" ""`. This returns the command line after the program's
+' line `"<exe>" "file" ` came back as `"file" ""`. This returns the command line after the program's
 ' name as it was given, as Command() does on Windows.
 Namespace Global.Microsoft.VisualBasic
     Friend Module CommandLine

@@ -1,7 +1,7 @@
 Imports Ionic.Zip
 
 ''' <summary>
-''' Starts the built program as the association's command does (`exe "file" `) and watches its
+''' Starts the built program as the association's command does (`"exe" "file" `) and watches its
 ''' window with xdotool.
 ''' </summary>
 Public Class CommandLineTests
@@ -72,8 +72,20 @@ Public Class CommandLineTests
         Using ui As New Ui
             Using child = Start(ui, ui.Wav("song.wav", 30))
                 Try
-                    WaitForWindow("GarleVik - Tr01.song.wav ")
-                    Assert.Equal({"Tr01.song.wav"}, Directory.GetFiles(Path.Combine(ui.Folder, Ui.TempFolder)).Select(Function(f) Path.GetFileName(f)))
+                    Dim window = WaitForWindow("GarleVik - Tr01.song.wav ")
+                    Dim temp = Path.Combine(ui.Folder, Ui.TempFolder)
+                    Assert.Equal({"Tr01.song.wav"}, Directory.GetFiles(temp).Select(Function(f) Path.GetFileName(f)))
+                    ' Open Playlist (centre (700, 44)): the new window loads the chosen list and does
+                    ' not read the program's argument again.
+                    Dim list = Playlist(ui)
+                    Dim size = Tool("getwindowgeometry --shell " & window).Split(ChrW(10)).Where(Function(l) l.StartsWith("WIDTH=") Or l.StartsWith("HEIGHT=")).Select(Function(l) CInt(l.Split("="c)(1))).ToArray()
+                    Tool("mousemove --window " & window & " " & size(0) * 700 \ 731 & " " & size(1) * 44 \ 614 & " click 1")
+                    Dim dialog = WaitForWindow("Choose Playlist")
+                    Tool("windowfocus " & dialog)
+                    Tool("type --window " & dialog & " " & list)
+                    Tool("key --window " & dialog & " Return")
+                    WaitForWindow("GarleVik - Tr01.a.wav ")
+                    Assert.Equal({"Tr01.a.wav", "Tr02.b.wav", "Tr03.c.wav"}, Directory.GetFiles(temp).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
                 Finally
                     child.Kill()
                 End Try

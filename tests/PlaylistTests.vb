@@ -25,9 +25,9 @@ Public Class PlaylistTests
     Public Sub NewPlaylistFromAFolderNumbersTheFilesInNameOrderAndPlaysTheFirst()
         Using ui As New Ui
             ui.Start()
-            File.WriteAllText(Path.Combine(ui.Wav("c.wav", folderName:="music"), "..", "notes.txt"), "not audio")
+            File.WriteAllText(Path.Combine(ui.Wav("c.WAV", folderName:="music"), "..", "notes.txt"), "not audio")
             Dim list = NewPlaylist(ui, "b.wav", "a.wav")
-            Dim expected = {"Tr01.a.wav", "Tr02.b.wav", "Tr03.c.wav"}
+            Dim expected = {"Tr01.a.wav", "Tr02.b.wav", "Tr03.c.WAV"}
             Assert.Equal(expected, Entries(list))
             Assert.Equal(expected, ui.Rows())
             Assert.Equal(expected, ui.TempFiles())
@@ -37,6 +37,20 @@ Public Class PlaylistTests
             Ui.Pump(3200)
             Assert.Equal("Ready", ui.Form.ToolStripStatusLabel1.Text)
             Assert.Equal(0, ui.Form.ToolStripProgressBar1.Value)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewPlaylistFromAFolderWithoutAudioListsAndPlaysNothing()
+        Using ui As New Ui
+            ui.Start()
+            File.WriteAllText(Path.Combine(ui.Folder, "notes.txt"), "not audio")
+            ui.AnswerMessage(DialogResult.Yes)
+            ui.AnswerFolder(ui.Folder)
+            ui.AnswerFile(Path.Combine(ui.Folder, "list.mdws"))
+            ui.Form.droidmusic.PerformClick()
+            Assert.Equal(0, ui.Form.PlayL.Items.Count)
+            Assert.Equal("Finished opening playlist with 0 songs", ui.Form.ToolStripStatusLabel1.Text)
         End Using
     End Sub
 
@@ -114,13 +128,19 @@ Public Class PlaylistTests
         Using ui As New Ui
             ui.Start()
             NewPlaylist(ui, "a.wav", "b.wav", "c.wav", "d.wav")
+            ui.Form.Button9.PerformClick()
+            ui.Form.Button6.PerformClick()
+            ui.Form.Button6.PerformClick()
             ui.Form.PlayL.Items(1).Selected = True
             ui.Form.Button10.PerformClick()
             Dim expected = {"Tr01.a.wav", "Tr02.c.wav", "Tr03.d.wav"}
             Assert.Equal(expected, ui.Rows())
             Assert.Equal(expected, ui.TempFiles())
+            ' In the playlist replay mode the removal's stop is no track end: nothing starts.
+            Ui.Pump(200)
+            Assert.Equal(WMPLib.WMPPlayState.wmppsStopped, ui.Form.MainPlayer.playState)
             ui.Form.Button6.PerformClick()
-            Assert.Equal("Tr02.c.wav", ui.Playing)
+            Assert.Equal("Tr03.d.wav", ui.Playing)
         End Using
     End Sub
 
@@ -184,6 +204,13 @@ Public Class PlaylistTests
         Using ui As New Ui
             Dim old = ui.Start()
             Dim list = NewPlaylist(ui, "a.wav", "b.wav")
+            Dim bad = Path.Combine(ui.Folder, "bad.mdws")
+            File.WriteAllText(bad, "not an archive")
+            ui.AnswerFile(bad)
+            ui.AnswerMessage(DialogResult.OK)
+            old.open.PerformClick()
+            Assert.StartsWith("Error : ", ui.Messages.Last())
+            Assert.True(old.Visible)
             ui.AnswerFile(list)
             old.open.PerformClick()
             Ui.Pump(200)

@@ -30,6 +30,6 @@ Public Class StartTests
             Assert.True(child.WaitForExit(60000))
         End Using
         Assert.Equal("MediaweesPlaylist", root.OpenSubKey(".mdws").GetValue(""))
-        Assert.Equal(exe & " ""%1"" ", root.OpenSubKey("MediaweesPlaylist\shell\open\command").GetValue(""))
+        Assert.Equal("""" & exe & """ ""%1"" ", root.OpenSubKey("MediaweesPlaylist\shell\open\command").GetValue(""))
     End Sub
 End Class
