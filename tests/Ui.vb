@@ -129,6 +129,8 @@ Public Class Ui
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Dispose()
         Next
+        ' Sends the windows' removal to the X server, so xdotool finds no stale window of these forms.
+        Application.DoEvents()
         Environment.CurrentDirectory = Path.GetTempPath()
         Try
             Directory.Delete(Folder, True)
