@@ -210,8 +210,8 @@ Public Class Form1
                 CheckAssociation()
             End If
         End If
-        ' opener is set by set1 before Show, so a form created from open_Click skips the first-run
-        ' association.
+        ' opener is set by PlayOpened before Show, so a form created from open_Click skips the
+        ' first-run association.
         If opener = True Then
 
         Else
@@ -328,12 +328,12 @@ Public Class Form1
             Case MsgBoxResult.Yes
                 Dim fold As New FolderBrowserDialog
                 If fold.ShowDialog() = DialogResult.OK Then
-                    Dim fold2 As New SaveFileDialog
-                    fold2.Title = "Save Playlist"
-                    fold2.Filter = "Mediawees Playlist (*.mdws)|*.mdws"
-                    If fold2.ShowDialog() = DialogResult.OK Then
+                    Dim savef As New SaveFileDialog
+                    savef.Title = "Save Playlist"
+                    savef.Filter = "Mediawees Playlist (*.mdws)|*.mdws"
+                    If savef.ShowDialog() = DialogResult.OK Then
                         compdone = False
-                        CompressDir(fold.SelectedPath, fold2.FileName, False)
+                        CompressDir(fold.SelectedPath, savef.FileName, False)
                         If compdone = True Then
                             PlayL.Items.Clear()
                             newpl = False
@@ -344,9 +344,9 @@ Public Class Form1
                             End Try
                             ' The new archive is reloaded so the list and the temp folder use the
                             ' archive's TrNN. names.
-                            UnzipFile(fold2.FileName)
+                            UnzipFile(savef.FileName)
                             lastplayed = 0
-                            curpl = fold2.FileName
+                            curpl = savef.FileName
                             ' A folder without audio files gives an empty playlist: playback stops.
                             If PlayL.Items.Count > 0 Then
                                 Dim splway() = spl.Split("/")
@@ -367,10 +367,10 @@ Public Class Form1
     End Sub
 
     Private Sub open_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles open.Click
-        Dim fold As New OpenFileDialog
-        fold.Title = "Choose Playlist"
-        fold.Filter = "Mediawees Playlist (*.mdws)|*.mdws"
-        If fold.ShowDialog() = DialogResult.OK Then
+        Dim openf As New OpenFileDialog
+        openf.Title = "Choose Playlist"
+        openf.Filter = "Mediawees Playlist (*.mdws)|*.mdws"
+        If openf.ShowDialog() = DialogResult.OK Then
             spl = ""
             PlayL.Items.Clear()
             newpl = False
@@ -394,14 +394,15 @@ Public Class Form1
 
                 End Try
             End Try
-            ' A new form is loaded from the chosen archive and shown, then this one closes. set1
-            ' needs at least one row in the new list, so a failed load keeps this form, stopped.
-            Dim use As New Form1
-            use.UnzipFile(fold.FileName)
-            If use.PlayL.Items.Count > 0 Then
-                Dim splway() = use.spl.Split("/")
-                use.set1(fold.FileName, splway(use.PlayL.Items(0).Index))
-                use.Show()
+            ' A new form is loaded from the chosen archive and shown, then this one closes.
+            ' PlayOpened needs at least one row in the new list, so a failed load keeps this form,
+            ' stopped.
+            Dim newForm As New Form1
+            newForm.UnzipFile(openf.FileName)
+            If newForm.PlayL.Items.Count > 0 Then
+                Dim splway() = newForm.spl.Split("/")
+                newForm.PlayOpened(openf.FileName, splway(newForm.PlayL.Items(0).Index))
+                newForm.Show()
                 Me.Close()
             Else
                 Button2_Click(Nothing, Nothing)
@@ -409,7 +410,7 @@ Public Class Form1
         End If
     End Sub
 
-    Sub set1(ByVal file As String, ByVal media As String)
+    Sub PlayOpened(ByVal file As String, ByVal media As String)
         curpl = file
         newpl = False
         MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & media)
@@ -629,12 +630,12 @@ Public Class Form1
             CompressDir("C:/Valnetia Technologies/mdws-temp/", curpl, True)
         Else
             If newpl = True And PlayL.Items.Count > 0 Then
-                Dim fold As New SaveFileDialog
-                fold.Title = "Save Playlist"
-                fold.Filter = "Mediawees Playlists (*.mdws)|*.mdws"
-                If fold.ShowDialog() = DialogResult.OK Then
-                    CompressDir("C:/Valnetia Technologies/mdws-temp/", fold.FileName, True)
-                    curpl = fold.FileName
+                Dim savef As New SaveFileDialog
+                savef.Title = "Save Playlist"
+                savef.Filter = "Mediawees Playlists (*.mdws)|*.mdws"
+                If savef.ShowDialog() = DialogResult.OK Then
+                    CompressDir("C:/Valnetia Technologies/mdws-temp/", savef.FileName, True)
+                    curpl = savef.FileName
                 End If
             End If
         End If
