@@ -181,8 +181,8 @@ Public Class Form1
                     curpl = argz
                     ' A load that failed (its message is shown) leaves no row to play.
                     If PlayL.Items.Count > 0 Then
-                        Dim splway() = spl.Split("/")
-                        MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
+                        Dim entries() = spl.Split("/")
+                        MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(PlayL.Items(0).Index))
                         Button1.Image = My.Resources.av_pause
                         lastplayed = PlayL.Items(0).Index
                         ControlTimer.Start()
@@ -200,8 +200,8 @@ Public Class Form1
                     spl = "Tr01." & IO.Path.GetFileName(argz)
                     PlayL.Items.Add("Tr01").SubItems.Add(IO.Path.GetFileName(argz))
                     curpl = argz
-                    Dim splway() = spl.Split("/")
-                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
+                    Dim entries() = spl.Split("/")
+                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(PlayL.Items(0).Index))
                     Button1.Image = My.Resources.av_pause
                     lastplayed = PlayL.Items(0).Index
                     ControlTimer.Start()
@@ -349,8 +349,8 @@ Public Class Form1
                             curpl = savef.FileName
                             ' A folder without audio files gives an empty playlist: playback stops.
                             If PlayL.Items.Count > 0 Then
-                                Dim splway() = spl.Split("/")
-                                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
+                                Dim entries() = spl.Split("/")
+                                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(PlayL.Items(0).Index))
                                 Button1.Image = My.Resources.av_pause
                                 lastplayed = PlayL.Items(0).Index
                                 ControlTimer.Start()
@@ -400,8 +400,8 @@ Public Class Form1
             Dim newForm As New Form1
             newForm.UnzipFile(openf.FileName)
             If newForm.PlayL.Items.Count > 0 Then
-                Dim splway() = newForm.spl.Split("/")
-                newForm.PlayOpened(openf.FileName, splway(newForm.PlayL.Items(0).Index))
+                Dim entries() = newForm.spl.Split("/")
+                newForm.PlayOpened(openf.FileName, entries(newForm.PlayL.Items(0).Index))
                 newForm.Show()
                 Me.Close()
             Else
@@ -421,8 +421,8 @@ Public Class Form1
     End Sub
 
     Private Sub PlayL_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PlayL.DoubleClick
-        Dim splway() = spl.Split("/")
-        MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.SelectedItems(0).Index))
+        Dim entries() = spl.Split("/")
+        MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(PlayL.SelectedItems(0).Index))
         Button1.Image = My.Resources.av_pause
         lastplayed = PlayL.SelectedItems(0).Index
     End Sub
@@ -448,39 +448,39 @@ Public Class Form1
         If MainPlayer.playState = WMPPlayState.wmppsStopped Then
             Select Case replay
                 Case "playlist"
-                    Dim splway() = spl.Split("/")
+                    Dim entries() = spl.Split("/")
                     Try
                         ' After the last row, playback wraps to row 0. The catch also restarts at
                         ' row 0.
                         If (lastplayed + 1) <> PlayL.Items.Count Then
-                            MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(lastplayed + 1))
+                            MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(lastplayed + 1))
                             Button1.Image = My.Resources.av_pause
                             MainPlayer.Ctlcontrols.play()
                             lastplayed = lastplayed + 1
                         Else
-                            MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(0))
+                            MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(0))
                             Button1.Image = My.Resources.av_pause
                             MainPlayer.Ctlcontrols.play()
                             lastplayed = 0
                         End If
                     Catch ex As Exception
-                        MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(0))
+                        MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(0))
                         Button1.Image = My.Resources.av_pause
                         MainPlayer.Ctlcontrols.play()
                         lastplayed = 0
                     End Try
 
                 Case "media"
-                    Dim splway() = spl.Split("/")
-                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(lastplayed))
+                    Dim entries() = spl.Split("/")
+                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(lastplayed))
                     Button1.Image = My.Resources.av_pause
                     MainPlayer.Ctlcontrols.play()
                 Case "shuffle"
-                    Dim splway() = spl.Split("/")
+                    Dim entries() = spl.Split("/")
                     ' Int(n * Rnd()) lies in 0..n-1. For example, 5 entries and Rnd 0.99 give
                     ' index 4.
-                    Dim playe As Integer = Int((splway.Length - 1 - 0 + 1) * Rnd() + 0)
-                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(playe))
+                    Dim playe As Integer = Int((entries.Length - 1 - 0 + 1) * Rnd() + 0)
+                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(playe))
                     Button1.Image = My.Resources.av_pause
                     MainPlayer.Ctlcontrols.play()
                     lastplayed = playe
@@ -494,18 +494,18 @@ Public Class Form1
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         If PlayL.Items.Count > 0 Then
             ControlTimer.Start()
-            Dim splway() = spl.Split("/")
+            Dim entries() = spl.Split("/")
             Try
                 ' From row 0 the index -1 throws, and the catch wraps to the last entry.
-                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(lastplayed - 1))
+                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(lastplayed - 1))
                 Button1.Image = My.Resources.av_pause
                 MainPlayer.Ctlcontrols.play()
                 lastplayed = lastplayed - 1
             Catch ex As Exception
-                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(splway.Length - 1))
+                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(entries.Length - 1))
                 Button1.Image = My.Resources.av_pause
                 MainPlayer.Ctlcontrols.play()
-                lastplayed = splway.Length - 1
+                lastplayed = entries.Length - 1
             End Try
         End If
     End Sub
@@ -513,15 +513,15 @@ Public Class Form1
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         If PlayL.Items.Count > 0 Then
             ControlTimer.Start()
-            Dim splway() = spl.Split("/")
+            Dim entries() = spl.Split("/")
             Try
                 ' Past the last entry the index throws, and the catch wraps to row 0.
-                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(lastplayed + 1))
+                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(lastplayed + 1))
                 Button1.Image = My.Resources.av_pause
                 MainPlayer.Ctlcontrols.play()
                 lastplayed = lastplayed + 1
             Catch ex As Exception
-                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(0))
+                MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(0))
                 Button1.Image = My.Resources.av_pause
                 MainPlayer.Ctlcontrols.play()
                 lastplayed = 0
@@ -569,7 +569,7 @@ Public Class Form1
         If selyn = True Then
             Dim dblLoc As Double
             dblLoc = e.Y
-            Dim str = spl.Split("/")
+            Dim entries = spl.Split("/")
             Try
                 ' The lookup uses x = 10 so any drop height maps to a row. Dropping below the last
                 ' row finds no item, which throws, and the catch moves the item to the end.
@@ -596,7 +596,7 @@ Public Class Form1
                 ' Finds the file's current number by locating its title in the pre-drag spl list.
                 ' That slot's "TrNN." name is the file as it exists on disk now.
                 For f = 1 To PlayL.Items.Count
-                    If str(f - 1).ToString.Substring(5) = PlayL.Items(l - 1).SubItems(1).Text Then
+                    If entries(f - 1).Substring(5) = PlayL.Items(l - 1).SubItems(1).Text Then
                         Dim pre As String = ""
                         If f >= 10 Then
                             pre = "Tr" & f.ToString
@@ -613,8 +613,8 @@ Public Class Form1
             Next
             Dim iTemp As String = ""
             For n = 1 To PlayL.Items.Count
-                str(n - 1) = PlayL.Items(n - 1).SubItems(0).Text & "." & PlayL.Items(n - 1).SubItems(1).Text
-                iTemp = iTemp & str(n - 1) & "/"
+                entries(n - 1) = PlayL.Items(n - 1).SubItems(0).Text & "." & PlayL.Items(n - 1).SubItems(1).Text
+                iTemp = iTemp & entries(n - 1) & "/"
             Next
             iTemp = iTemp.TrimEnd("/")
             spl = iTemp
@@ -670,8 +670,8 @@ Public Class Form1
             curpl = "NONE"
             newpl = True
             spl = "Tr01." & openf.SafeFileName
-            Dim splway() = spl.Split("/")
-            MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & splway(PlayL.Items(0).Index))
+            Dim entries() = spl.Split("/")
+            MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(PlayL.Items(0).Index))
             Button1.Image = My.Resources.av_pause
             lastplayed = PlayL.Items(0).Index
             ControlTimer.Start()
@@ -679,22 +679,21 @@ Public Class Form1
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
-        Dim allwy = spl.Split("/")
+        Dim entries = spl.Split("/")
         ' Adding is offered only when a playlist is loaded, i.e. the first entry is longer than
         ' two characters.
-        If allwy.Length >= 1 And allwy(0).ToString.Length > 2 Then
+        If entries.Length >= 1 And entries(0).Length > 2 Then
             Dim openf As New OpenFileDialog
             openf.Title = "Choose Media"
             openf.Filter = "All Music Files (*.mp3,*.wma,*.wav,*.mp2,*.mpa,*.midi,*.mid,*.rmi,*.aif,*.aifc,*.aiff,*.au,*.snd)|*.mp3;*.wma;*.wav;*.mp2;*.mpa;*.midi;*.mid;*.rmi;*.aif;*.aifc;*.aiff;*.au;*.snd"
             If openf.ShowDialog = DialogResult.OK Then
                 Dim ite As String = ""
-                Dim al = spl.Split("/")
                 ' Zero-padding follows the last entry's number. A last entry of Tr08 with 8 tracks
                 ' gives "Tr09", while Tr09 with 9 tracks gives "Tr10".
-                If Int32.Parse(al(al.Length - 1).ToString.Split(".")(0).Substring(2)) < 9 Then
-                    ite = "Tr0" & (al.Length + 1).ToString
+                If Int32.Parse(entries(entries.Length - 1).Split(".")(0).Substring(2)) < 9 Then
+                    ite = "Tr0" & (entries.Length + 1).ToString
                 Else
-                    ite = "Tr" & (al.Length + 1).ToString
+                    ite = "Tr" & (entries.Length + 1).ToString
                 End If
                 My.Computer.FileSystem.CopyFile(openf.FileName, "C:/Valnetia Technologies/mdws-temp/" & ite & "." & openf.SafeFileName)
                 If spl = "" Then
