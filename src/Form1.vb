@@ -102,17 +102,17 @@ Public Class Form1
                             Or ext.EndsWith("mp2") Or ext.EndsWith("mpa") Or ext.EndsWith("mid") _
                             Or ext.EndsWith("midi") Or ext.EndsWith("rmi") Or ext.EndsWith("aif") _
                             Or ext.EndsWith("aifc") Or ext.EndsWith("aiff") Or ext.EndsWith("au") Or ext.EndsWith("snd") Then
-                            Dim enit As ZipEntry = ziper.AddFile(fil.FullName)
+                            Dim entry As ZipEntry = ziper.AddFile(fil.FullName)
                             ' With saver, files already carry their TrNN. prefix from the temp
                             ' folder and keep it. Otherwise they are numbered in name
                             ' order, e.g. counter 7 gives "Tr07.x.mp3" and counter 12 gives
                             ' "Tr12.x.mp3".
                             If saver = True Then
-                                enit.FileName = fil.Name
+                                entry.FileName = fil.Name
                             ElseIf counter < 10 Then
-                                enit.FileName = "Tr0" & counter.ToString & "." & fil.Name
+                                entry.FileName = "Tr0" & counter.ToString & "." & fil.Name
                             Else
-                                enit.FileName = "Tr" & counter.ToString & "." & fil.Name
+                                entry.FileName = "Tr" & counter.ToString & "." & fil.Name
                             End If
                             counter += 1
                         End If
@@ -479,11 +479,11 @@ Public Class Form1
                     Dim entries() = spl.Split("/")
                     ' Int(n * Rnd()) lies in 0..n-1. For example, 5 entries and Rnd 0.99 give
                     ' index 4.
-                    Dim playe As Integer = Int((entries.Length - 1 - 0 + 1) * Rnd() + 0)
-                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(playe))
+                    Dim pick As Integer = Int(entries.Length * Rnd())
+                    MainPlayer.currentMedia = MainPlayer.newMedia("C:/Valnetia Technologies/mdws-temp/" & entries(pick))
                     Button1.Image = My.Resources.av_pause
                     MainPlayer.Ctlcontrols.play()
-                    lastplayed = playe
+                    lastplayed = pick
                 Case Else
             End Select
         End If
@@ -591,8 +591,8 @@ Public Class Form1
                 End If
                 PlayL.Items(l - 1).SubItems(0).Text = pref
 
-                Dim old As String = PlayL.Items(l - 1).SubItems(0).Text & "." & PlayL.Items(l - 1).SubItems(1).Text
-                Dim moveto As String = ""
+                Dim newName As String = PlayL.Items(l - 1).SubItems(0).Text & "." & PlayL.Items(l - 1).SubItems(1).Text
+                Dim oldName As String = ""
                 ' Finds the file's current number by locating its title in the pre-drag spl list.
                 ' That slot's "TrNN." name is the file as it exists on disk now.
                 For f = 1 To PlayL.Items.Count
@@ -603,21 +603,20 @@ Public Class Form1
                         Else
                             pre = "Tr0" & f.ToString
                         End If
-                        moveto = pre & "." & PlayL.Items(l - 1).SubItems(1).Text
+                        oldName = pre & "." & PlayL.Items(l - 1).SubItems(1).Text
                         Exit For
                     End If
                 Next
-                If moveto <> old Then
-                    My.Computer.FileSystem.RenameFile("C:/Valnetia Technologies/mdws-temp/" & moveto, old)
+                If oldName <> newName Then
+                    My.Computer.FileSystem.RenameFile("C:/Valnetia Technologies/mdws-temp/" & oldName, newName)
                 End If
             Next
-            Dim iTemp As String = ""
+            Dim joined As String = ""
             For n = 1 To PlayL.Items.Count
                 entries(n - 1) = PlayL.Items(n - 1).SubItems(0).Text & "." & PlayL.Items(n - 1).SubItems(1).Text
-                iTemp = iTemp & entries(n - 1) & "/"
+                joined = joined & entries(n - 1) & "/"
             Next
-            iTemp = iTemp.TrimEnd("/")
-            spl = iTemp
+            spl = joined.TrimEnd("/")
             selyn = False
         End If
     End Sub
@@ -687,25 +686,25 @@ Public Class Form1
             openf.Title = "Choose Media"
             openf.Filter = "All Music Files (*.mp3,*.wma,*.wav,*.mp2,*.mpa,*.midi,*.mid,*.rmi,*.aif,*.aifc,*.aiff,*.au,*.snd)|*.mp3;*.wma;*.wav;*.mp2;*.mpa;*.midi;*.mid;*.rmi;*.aif;*.aifc;*.aiff;*.au;*.snd"
             If openf.ShowDialog = DialogResult.OK Then
-                Dim ite As String = ""
+                Dim pref As String = ""
                 ' Zero-padding follows the last entry's number. A last entry of Tr08 with 8 tracks
                 ' gives "Tr09", while Tr09 with 9 tracks gives "Tr10".
                 If Int32.Parse(entries(entries.Length - 1).Split(".")(0).Substring(2)) < 9 Then
-                    ite = "Tr0" & (entries.Length + 1).ToString
+                    pref = "Tr0" & (entries.Length + 1).ToString
                 Else
-                    ite = "Tr" & (entries.Length + 1).ToString
+                    pref = "Tr" & (entries.Length + 1).ToString
                 End If
-                My.Computer.FileSystem.CopyFile(openf.FileName, "C:/Valnetia Technologies/mdws-temp/" & ite & "." & openf.SafeFileName)
+                My.Computer.FileSystem.CopyFile(openf.FileName, "C:/Valnetia Technologies/mdws-temp/" & pref & "." & openf.SafeFileName)
                 If spl = "" Then
-                    spl = ite & "." & openf.SafeFileName
+                    spl = pref & "." & openf.SafeFileName
                 Else
-                    spl = spl + "/" + ite & "." & openf.SafeFileName
+                    spl = spl + "/" + pref & "." & openf.SafeFileName
                 End If
                 Dim newi = New ListViewItem
                 newi.SubItems.Clear()
                 newi.BeginEdit()
                 Dim newiname = New ListViewItem.ListViewSubItem
-                newiname.Text = ite
+                newiname.Text = pref
                 newi.Name = newiname.Text
                 newi.SubItems.Insert(0, newiname)
                 Dim newititle = New ListViewItem.ListViewSubItem
@@ -727,33 +726,32 @@ Public Class Form1
             MainPlayer.Ctlcontrols.stop()
             My.Computer.FileSystem.DeleteFile("C:/Valnetia Technologies/mdws-temp/" & PlayL.SelectedItems(0).SubItems(0).Text & "." & PlayL.SelectedItems(0).SubItems(1).Text)
             spl = ""
-            For zz = 0 To PlayL.SelectedItems(0).Index - 1
-                spl &= PlayL.Items(zz).SubItems(0).Text & "." & PlayL.Items(zz).SubItems(1).Text & "/"
+            For row = 0 To PlayL.SelectedItems(0).Index - 1
+                spl &= PlayL.Items(row).SubItems(0).Text & "." & PlayL.Items(row).SubItems(1).Text & "/"
             Next
 
-            Dim many As Integer
-            many = PlayL.SelectedItems(0).Index
+            Dim removed As Integer = PlayL.SelectedItems(0).Index
             ' lastplayed keeps to its track while later rows shift down. When its own row goes, it
             ' steps back one row (row 0 stays), so it still names a row.
-            If lastplayed >= many And lastplayed > 0 Then lastplayed -= 1
+            If lastplayed >= removed And lastplayed > 0 Then lastplayed -= 1
             PlayL.SelectedItems(0).Remove()
 
             ' Rows after the removed one shift down by one number, and their files are renamed to
             ' match. For example, removing Tr02 from Tr01..Tr04 turns Tr03 into Tr02 and Tr04 into
             ' Tr03.
-            For xz = many To PlayL.Items.Count - 1
-                Dim ite As String = ""
-                If xz + 1 >= 10 Then
-                    ite = "Tr" & (xz + 1).ToString
+            For row = removed To PlayL.Items.Count - 1
+                Dim pref As String = ""
+                If row + 1 >= 10 Then
+                    pref = "Tr" & (row + 1).ToString
                 Else
-                    ite = "Tr0" & (xz + 1).ToString
+                    pref = "Tr0" & (row + 1).ToString
                 End If
-                My.Computer.FileSystem.RenameFile("C:/Valnetia Technologies/mdws-temp/" & PlayL.Items(xz).SubItems(0).Text & "." & PlayL.Items(xz).SubItems(1).Text, ite & "." & PlayL.Items(xz).SubItems(1).Text)
-                PlayL.Items(xz).SubItems(0).Text = ite
-                spl &= ite & "." & PlayL.Items(xz).SubItems(1).Text & "/"
-                Dim copied As ListViewItem = PlayL.Items(xz)
-                PlayL.Items(xz).Remove()
-                PlayL.Items.Insert(xz, copied)
+                My.Computer.FileSystem.RenameFile("C:/Valnetia Technologies/mdws-temp/" & PlayL.Items(row).SubItems(0).Text & "." & PlayL.Items(row).SubItems(1).Text, pref & "." & PlayL.Items(row).SubItems(1).Text)
+                PlayL.Items(row).SubItems(0).Text = pref
+                spl &= pref & "." & PlayL.Items(row).SubItems(1).Text & "/"
+                Dim copied As ListViewItem = PlayL.Items(row)
+                PlayL.Items(row).Remove()
+                PlayL.Items.Insert(row, copied)
             Next
             ' Every appended entry ends with "/", so the final separator is cut. With at least one
             ' row left this is never empty.
