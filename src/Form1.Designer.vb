@@ -63,7 +63,7 @@ Partial Class Form1
         Me.save = New System.Windows.Forms.Button()
         Me.Button6 = New System.Windows.Forms.Button()
         Me.Button3 = New System.Windows.Forms.Button()
-        Me.droidmusic = New System.Windows.Forms.Button()
+        Me.newPlaylist = New System.Windows.Forms.Button()
         Me.Button5 = New System.Windows.Forms.Button()
         Me.Button4 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
@@ -407,16 +407,16 @@ Partial Class Form1
         Me.Button3.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Button3.UseVisualStyleBackColor = False
         '
-        'droidmusic
+        'newPlaylist
         '
-        Me.droidmusic.Image = Global.GarleVik.My.Resources.Resources.cd
-        Me.droidmusic.Location = New System.Drawing.Point(673, 150)
-        Me.droidmusic.Name = "droidmusic"
-        Me.droidmusic.Size = New System.Drawing.Size(55, 65)
-        Me.droidmusic.TabIndex = 9
-        Me.droidmusic.Text = "New Playlist"
-        Me.droidmusic.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.droidmusic.UseVisualStyleBackColor = True
+        Me.newPlaylist.Image = Global.GarleVik.My.Resources.Resources.cd
+        Me.newPlaylist.Location = New System.Drawing.Point(673, 150)
+        Me.newPlaylist.Name = "newPlaylist"
+        Me.newPlaylist.Size = New System.Drawing.Size(55, 65)
+        Me.newPlaylist.TabIndex = 9
+        Me.newPlaylist.Text = "New Playlist"
+        Me.newPlaylist.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.newPlaylist.UseVisualStyleBackColor = True
         '
         'Button5
         '
@@ -505,7 +505,7 @@ Partial Class Form1
         Me.Controls.Add(Me.Button3)
         Me.Controls.Add(Me.Dur)
         Me.Controls.Add(Me.Vol)
-        Me.Controls.Add(Me.droidmusic)
+        Me.Controls.Add(Me.newPlaylist)
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.Button4)
         Me.Controls.Add(Me.Button2)
@@ -530,7 +530,7 @@ Partial Class Form1
     Friend WithEvents Button4 As System.Windows.Forms.Button
     Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
-    Friend WithEvents droidmusic As System.Windows.Forms.Button
+    Friend WithEvents newPlaylist As System.Windows.Forms.Button
     Friend WithEvents open As System.Windows.Forms.Button
     Friend WithEvents Vol As gTrackBar.gTrackBar
     Friend WithEvents Dur As gTrackBar.gTrackBar

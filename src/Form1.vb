@@ -323,7 +323,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub droidmusic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles droidmusic.Click
+    Private Sub newPlaylist_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles newPlaylist.Click
         Select Case MsgBox("Do you have all the songs in one folder ?", MsgBoxStyle.YesNoCancel, "GarleVik")
             Case MsgBoxResult.Yes
                 Dim fold As New FolderBrowserDialog

@@ -11,7 +11,7 @@ Public Class PlaylistTests
         ui.AnswerMessage(DialogResult.Yes)
         ui.AnswerFolder(Path.Combine(ui.Folder, "music"))
         ui.AnswerFile(list)
-        ui.Form.droidmusic.PerformClick()
+        ui.Form.newPlaylist.PerformClick()
         Return list
     End Function
 
@@ -48,7 +48,7 @@ Public Class PlaylistTests
             ui.AnswerMessage(DialogResult.Yes)
             ui.AnswerFolder(ui.Folder)
             ui.AnswerFile(Path.Combine(ui.Folder, "list.mdws"))
-            ui.Form.droidmusic.PerformClick()
+            ui.Form.newPlaylist.PerformClick()
             Assert.Equal(0, ui.Form.PlayL.Items.Count)
             Assert.Equal("Finished opening playlist with 0 songs", ui.Form.ToolStripStatusLabel1.Text)
         End Using
@@ -66,7 +66,7 @@ Public Class PlaylistTests
             ui.AnswerFolder(Path.Combine(ui.Folder, "music"))
             ui.AnswerFile(list)
             ui.AnswerMessage(DialogResult.OK)
-            ui.Form.droidmusic.PerformClick()
+            ui.Form.newPlaylist.PerformClick()
             Assert.Equal("The number of songs  must be less than 100 songs", ui.Messages.Last())
             Assert.False(File.Exists(list))
             Assert.Equal(0, ui.Form.PlayL.Items.Count)
@@ -95,7 +95,7 @@ Public Class PlaylistTests
             ui.AnswerMessage(DialogResult.No)
             ui.AnswerMessage(DialogResult.OK)
             ui.AnswerFile(ui.Wav("song.wav"))
-            ui.Form.droidmusic.PerformClick()
+            ui.Form.newPlaylist.PerformClick()
             Assert.Equal("Choose the first media item now, but don't forget to save your playlist when done!", ui.Messages.Last())
             Assert.Equal({"Tr01.song.wav"}, ui.Rows())
             Assert.Equal("Tr01.song.wav", ui.Playing)
